@@ -762,95 +762,95 @@ Public Class GrowthCharts
         If weight = 10 Then
             Return 1651
         ElseIf weight < 20 And weight > 10 Then
-            Return CInt(1651 - (weight - 10) / 9 * 28)
+            Return CInt(1651 - (weight - 10) / 10 * 28)
         ElseIf weight = 20 Then
             Return 1623
         ElseIf weight < 30 And weight > 20 Then
-            Return CInt(1623 - (weight - 20) / 9 * 43)
+            Return CInt(1623 - (weight - 20) / 10 * 43)
         ElseIf weight = 30 Then
             Return 1580
         ElseIf weight < 40 And weight > 30 Then
-            Return CInt(1580 - (weight - 30) / 9 * 42)
+            Return CInt(1580 - (weight - 30) / 10 * 42)
         ElseIf weight = 40 Then
             Return 1538
         ElseIf weight < 50 And weight > 40 Then
-            Return CInt(1538 - (weight - 40) / 9 * 42)
+            Return CInt(1538 - (weight - 40) / 10 * 42)
         ElseIf weight = 50 Then
             Return 1496
         ElseIf weight < 60 And weight > 50 Then
-            Return CInt(1496 - (weight - 50) / 9 * 42)
+            Return CInt(1496 - (weight - 50) / 10 * 42)
         ElseIf weight = 60 Then
             Return 1454
         ElseIf weight < 70 And weight > 60 Then
-            Return CInt(1454 - (weight - 60) / 9 * 42)
+            Return CInt(1454 - (weight - 60) / 10 * 42)
         ElseIf weight = 70 Then
             Return 1412
         ElseIf weight < 80 And weight > 70 Then
-            Return CInt(1412 - (weight - 70) / 9 * 43)
+            Return CInt(1412 - (weight - 70) / 10 * 43)
         ElseIf weight = 80 Then
             Return 1369
         ElseIf weight < 90 And weight > 80 Then
-            Return CInt(1369 - (weight - 80) / 9 * 42)
+            Return CInt(1369 - (weight - 80) / 10 * 42)
         ElseIf weight = 90 Then
             Return 1327
         ElseIf weight < 100 And weight > 90 Then
-            Return CInt(1327 - (weight - 90) / 9 * 42)
+            Return CInt(1327 - (weight - 90) / 10 * 42)
         ElseIf weight = 100 Then
             Return 1285
         ElseIf weight < 110 And weight > 100 Then
-            Return CInt(1285 - (weight - 100) / 9 * 42)
+            Return CInt(1285 - (weight - 100) / 10 * 42)
         ElseIf weight = 110 Then
             Return 1243
         ElseIf weight < 120 And weight > 110 Then
-            Return CInt(1243 - (weight - 110) / 9 * 42)
+            Return CInt(1243 - (weight - 110) / 10 * 42)
         ElseIf weight = 120 Then
             Return 1201
         ElseIf weight < 130 And weight > 120 Then
-            Return CInt(1201 - (weight - 120) / 9 * 42)
+            Return CInt(1201 - (weight - 120) / 10 * 42)
         ElseIf weight = 130 Then
             Return 1159
         ElseIf weight < 140 And weight > 130 Then
-            Return CInt(1159 - (weight - 130) / 9 * 43)
+            Return CInt(1159 - (weight - 130) / 10 * 43)
         ElseIf weight = 140 Then
             Return 1116
         ElseIf weight < 150 And weight > 140 Then
-            Return CInt(1116 - (weight - 140) / 9 * 42)
+            Return CInt(1116 - (weight - 140) / 10 * 42)
         ElseIf weight = 150 Then
             Return 1074
         ElseIf weight < 160 And weight > 150 Then
-            Return CInt(1074 - (weight - 150) / 9 * 41)
+            Return CInt(1074 - (weight - 150) / 10 * 41)
         ElseIf weight = 160 Then
             Return 1033
         ElseIf weight < 170 And weight > 160 Then
-            Return CInt(1033 - (weight - 160) / 9 * 43)
+            Return CInt(1033 - (weight - 160) / 10 * 43)
         ElseIf weight = 170 Then
             Return 990
         ElseIf weight < 180 And weight > 170 Then
-            Return CInt(990 - (weight - 170) / 9 * 42)
+            Return CInt(990 - (weight - 170) / 10 * 42)
         ElseIf weight = 180 Then
             Return 948
         ElseIf weight < 190 And weight > 180 Then
-            Return CInt(948 - (weight - 180) / 9 * 42)
+            Return CInt(948 - (weight - 180) / 10 * 42)
         ElseIf weight = 190 Then
             Return 906
         ElseIf weight < 200 And weight > 190 Then
-            Return CInt(906 - (weight - 190) / 9 * 42)
+            Return CInt(906 - (weight - 190) / 10 * 42)
         ElseIf weight = 200 Then
             Return 864
         ElseIf weight < 210 And weight > 200 Then
-            Return CInt(864 - (weight - 200) / 9 * 43)
+            Return CInt(864 - (weight - 200) / 10 * 43)
         ElseIf weight = 210 Then
             Return 821
         ElseIf weight < 220 And weight > 210 Then
-            Return CInt(821 - (weight - 210) / 9 * 41)
+            Return CInt(821 - (weight - 210) / 10 * 41)
         ElseIf weight = 220 Then
             Return 780
         ElseIf weight < 230 And weight > 220 Then
-            Return CInt(780 - (weight - 220) / 9 * 43)
+            Return CInt(780 - (weight - 220) / 10 * 43)
         ElseIf weight = 230 Then
             Return 737
         ElseIf weight < 240 And weight > 230 Then
-            Return CInt(737 - (weight - 230) / 9 * 42)
+            Return CInt(737 - (weight - 230) / 10 * 42)
         ElseIf weight = 240 Then
             Return 695
         ElseIf weight > 240 Then
@@ -867,15 +867,15 @@ Public Class GrowthCharts
         If height = 30 Then
             Return 1326
         ElseIf height < 31 And height > 30 Then
-            Return CInt((37 - height) * 23 + 1303)
+            Return CInt((31 - height) * 23 + 1303)
         ElseIf height = 31 Then
             Return 1303
         ElseIf height < 32 And height > 31 Then
-            Return CInt((36 - height) * 26 + 1277)
+            Return CInt((32 - height) * 26 + 1277)
         ElseIf height = 32 Then
             Return 1277
         ElseIf height < 33 And height > 32 Then
-            Return CInt((35 - height) * 22 + 1255)
+            Return CInt((33 - height) * 22 + 1255)
         ElseIf height = 33 Then
             Return 1255
         ElseIf height < 34 And height > 33 Then
@@ -883,171 +883,171 @@ Public Class GrowthCharts
         ElseIf height = 34 Then
             Return 1231
         ElseIf height < 35 And height > 34 Then
-            Return CInt((33 - height) * 23 + 1208)
+            Return CInt((35 - height) * 23 + 1208)
         ElseIf height = 35 Then
             Return 1208
         ElseIf height < 36 And height > 35 Then
-            Return CInt((32 - height) * 24 + 1184)
+            Return CInt((36 - height) * 24 + 1184)
         ElseIf height = 36 Then
             Return 1184
         ElseIf height < 37 And height > 36 Then
-            Return CInt((31 - height) * 23 + 1161)
+            Return CInt((37 - height) * 23 + 1161)
         ElseIf height = 37 Then
             Return 1161
         ElseIf height < 38 And height > 37 Then
-            Return CInt((30 - height) * 24 + 1137)
+            Return CInt((38 - height) * 24 + 1137)
         ElseIf height = 38 Then
             Return 1137
         ElseIf height < 39 And height > 38 Then
-            Return CInt((29 - height) * 23 + 1114)
+            Return CInt((39 - height) * 23 + 1114)
         ElseIf height = 39 Then
             Return 1114
         ElseIf height < 40 And height > 39 Then
-            Return CInt((28 - height) * 24 + 1090)
+            Return CInt((40 - height) * 24 + 1090)
         ElseIf height = 40 Then
             Return 1090
         ElseIf height < 41 And height > 40 Then
-            Return CInt((27 - height) * 23 + 1067)
+            Return CInt((41 - height) * 23 + 1067)
         ElseIf height = 41 Then
             Return 1067
         ElseIf height < 42 And height > 41 Then
-            Return CInt((26 - height) * 23 + 1044)
+            Return CInt((42 - height) * 23 + 1044)
         ElseIf height = 42 Then
             Return 1044
         ElseIf height < 43 And height > 42 Then
-            Return CInt((25 - height) * 24 + 1020)
+            Return CInt((43 - height) * 24 + 1020)
         ElseIf height = 43 Then
             Return 1020
         ElseIf height < 44 And height > 43 Then
-            Return CInt((24 - height) * 24 + 996)
+            Return CInt((44 - height) * 24 + 996)
         ElseIf height = 44 Then
             Return 996
         ElseIf height < 45 And height > 44 Then
-            Return CInt((23 - height) * 23 + 973)
+            Return CInt((45 - height) * 23 + 973)
         ElseIf height = 45 Then
             Return 973
         ElseIf height < 46 And height > 45 Then
-            Return CInt((22 - height) * 23 + 950)
+            Return CInt((46 - height) * 23 + 950)
         ElseIf height = 46 Then
             Return 950
         ElseIf height < 47 And height > 46 Then
-            Return (21 - height) * 24 + 926
+            Return (47 - height) * 24 + 926
         ElseIf height = 47 Then
             Return 926
         ElseIf height < 48 And height > 47 Then
-            Return CInt((20 - height) * 24 + 902)
+            Return CInt((48 - height) * 24 + 902)
         ElseIf height = 48 Then
             Return 902
         ElseIf height < 49 And height > 48 Then
-            Return CInt((19 - height) * 23 + 879)
+            Return CInt((49 - height) * 23 + 879)
         ElseIf height = 49 Then
             Return 879
         ElseIf height < 50 And height > 49 Then
-            Return CInt((18 - height) * 23 + 856)
+            Return CInt((50 - height) * 23 + 856)
         ElseIf height = 50 Then
             Return 856
         ElseIf height < 51 And height > 50 Then
-            Return CInt((17 - height) * 24 + 832)
+            Return CInt((51 - height) * 24 + 832)
         ElseIf height = 51 Then
             Return 832
         ElseIf height < 52 And height > 51 Then
-            Return CInt((16 - height) * 24 + 808)
+            Return CInt((52 - height) * 24 + 808)
         ElseIf height = 52 Then
             Return 808
         ElseIf height < 53 And height > 52 Then
-            Return CInt((15 - height) * 23 + 785)
+            Return CInt((53 - height) * 23 + 785)
         ElseIf height = 53 Then
             Return 785
         ElseIf height < 54 And height > 53 Then
-            Return CInt((14 - height) * 24 + 761)
+            Return CInt((54 - height) * 24 + 761)
         ElseIf height = 54 Then
             Return 761
         ElseIf height < 55 And height > 54 Then
-            Return CInt((13 - height) * 23 + 738)
+            Return CInt((55 - height) * 23 + 738)
         ElseIf height = 55 Then
             Return 738
         ElseIf height < 56 And height > 55 Then
-            Return CInt((12 - height) * 24 + 714)
+            Return CInt((56 - height) * 24 + 714)
         ElseIf height = 56 Then
             Return 714
         ElseIf height < 57 And height > 56 Then
-            Return CInt((11 - height) * 23 + 691)
+            Return CInt((57 - height) * 23 + 691)
         ElseIf height = 57 Then
             Return 691
         ElseIf height < 58 And height > 57 Then
-            Return CInt((16 - height) * 24 + 667)
+            Return CInt((58 - height) * 24 + 667)
         ElseIf height = 58 Then
             Return 667
         ElseIf height < 59 And height > 58 Then
-            Return CInt((15 - height) * 23 + 644)
+            Return CInt((59 - height) * 23 + 644)
         ElseIf height = 59 Then
             Return 644
         ElseIf height < 60 And height > 59 Then
-            Return CInt((14 - height) * 24 + 620)
+            Return CInt((60 - height) * 24 + 620)
         ElseIf height = 60 Then
             Return 620
         ElseIf height < 61 And height > 60 Then
-            Return CInt((13 - height) * 23 + 597)
+            Return CInt((61 - height) * 23 + 597)
         ElseIf height = 61 Then
             Return 597
         ElseIf height < 62 And height > 61 Then
-            Return CInt((12 - height) * 24 + 573)
+            Return CInt((62 - height) * 24 + 573)
         ElseIf height = 62 Then
             Return 573
         ElseIf height < 63 And height > 62 Then
-            Return CInt((11 - height) * 23 + 550)
+            Return CInt((63 - height) * 23 + 550)
         ElseIf height = 63 Then
             Return 550
         ElseIf height < 64 And height > 63 Then
-            Return CInt((14 - height) * 23 + 527)
+            Return CInt((64 - height) * 23 + 527)
         ElseIf height = 64 Then
             Return 527
         ElseIf height < 65 And height > 64 Then
-            Return CInt((13 - height) * 24 + 503)
+            Return CInt((65 - height) * 24 + 503)
         ElseIf height = 65 Then
             Return 503
         ElseIf height < 66 And height > 65 Then
-            Return CInt((12 - height) * 23 + 480)
+            Return CInt((66 - height) * 23 + 480)
         ElseIf height = 66 Then
             Return 480
         ElseIf height < 67 And height > 66 Then
-            Return CInt((11 - height) * 24 + 456)
+            Return CInt((67 - height) * 24 + 456)
         ElseIf height = 67 Then
             Return 456
         ElseIf height < 68 And height > 67 Then
-            Return CInt((16 - height) * 23 + 433)
+            Return CInt((68 - height) * 23 + 433)
         ElseIf height = 68 Then
             Return 433
         ElseIf height < 69 And height > 68 Then
-            Return CInt((15 - height) * 24 + 409)
+            Return CInt((69 - height) * 24 + 409)
         ElseIf height = 69 Then
             Return 409
         ElseIf height < 70 And height > 69 Then
-            Return CInt((14 - height) * 23 + 386)
+            Return CInt((70 - height) * 23 + 386)
         ElseIf height = 70 Then
             Return 386
         ElseIf height < 71 And height > 70 Then
-            Return CInt((13 - height) * 24 + 362)
+            Return CInt((71 - height) * 24 + 362)
         ElseIf height = 71 Then
             Return 362
         ElseIf height < 72 And height > 71 Then
-            Return CInt((12 - height) * 24 + 338)
+            Return CInt((72 - height) * 24 + 338)
         ElseIf height = 72 Then
             Return 338
         ElseIf height < 73 And height > 72 Then
-            Return CInt((11 - height) * 23 + 315)
+            Return CInt((73 - height) * 23 + 315)
         ElseIf height = 73 Then
             Return 315
         ElseIf height < 74 And height > 73 Then
-            Return CInt((13 - height) * 24 + 291)
+            Return CInt((74 - height) * 24 + 291)
         ElseIf height = 74 Then
             Return 291
         ElseIf height < 75 And height > 74 Then
-            Return CInt((12 - height) * 23 + 268)
+            Return CInt((75 - height) * 23 + 268)
         ElseIf height = 75 Then
             Return 268
         ElseIf height < 76 And height > 75 Then
-            Return CInt((11 - height) * 23 + 245)
+            Return CInt((76 - height) * 23 + 245)
         ElseIf height = 76 Then
             Return 245
 
@@ -1149,95 +1149,95 @@ Public Class GrowthCharts
         If weight = 10 Then
             Return 1428
         ElseIf weight < 20 And weight > 10 Then
-            Return CInt(1428 - (weight - 10) / 9 * 25)
+            Return CInt(1428 - (weight - 10) / 10 * 25)
         ElseIf weight = 20 Then
             Return 1403
         ElseIf weight < 30 And weight > 20 Then
-            Return CInt(1403 - (weight - 20) / 9 * 36)
+            Return CInt(1403 - (weight - 20) / 10 * 36)
         ElseIf weight = 30 Then
             Return 1367
         ElseIf weight < 40 And weight > 30 Then
-            Return CInt(1367 - (weight - 30) / 9 * 37)
+            Return CInt(1367 - (weight - 30) / 10 * 37)
         ElseIf weight = 40 Then
             Return 1330
         ElseIf weight < 50 And weight > 40 Then
-            Return CInt(1330 - (weight - 40) / 9 * 36)
+            Return CInt(1330 - (weight - 40) / 10 * 36)
         ElseIf weight = 50 Then
             Return 1294
         ElseIf weight < 60 And weight > 50 Then
-            Return CInt(1294 - (weight - 50) / 9 * 37)
+            Return CInt(1294 - (weight - 50) / 10 * 37)
         ElseIf weight = 60 Then
             Return 1257
         ElseIf weight < 70 And weight > 60 Then
-            Return CInt(1257 - (weight - 60) / 9 * 36)
+            Return CInt(1257 - (weight - 60) / 10 * 36)
         ElseIf weight = 70 Then
             Return 1221
         ElseIf weight < 80 And weight > 70 Then
-            Return CInt(1221 - (weight - 70) / 9 * 36)
+            Return CInt(1221 - (weight - 70) / 10 * 36)
         ElseIf weight = 80 Then
             Return 1185
         ElseIf weight < 90 And weight > 80 Then
-            Return CInt(1185 - (weight - 80) / 9 * 37)
+            Return CInt(1185 - (weight - 80) / 10 * 37)
         ElseIf weight = 90 Then
             Return 1148
         ElseIf weight < 100 And weight > 90 Then
-            Return CInt(1148 - (weight - 90) / 9 * 37)
+            Return CInt(1148 - (weight - 90) / 10 * 37)
         ElseIf weight = 100 Then
             Return 1111
         ElseIf weight < 110 And weight > 100 Then
-            Return CInt(1111 - (weight - 100) / 9 * 36)
+            Return CInt(1111 - (weight - 100) / 10 * 36)
         ElseIf weight = 110 Then
             Return 1075
         ElseIf weight < 120 And weight > 110 Then
-            Return CInt(1075 - (weight - 110) / 9 * 36)
+            Return CInt(1075 - (weight - 110) / 10 * 36)
         ElseIf weight = 120 Then
             Return 1039
         ElseIf weight < 130 And weight > 120 Then
-            Return CInt(1039 - (weight - 120) / 9 * 37)
+            Return CInt(1039 - (weight - 120) / 10 * 37)
         ElseIf weight = 130 Then
             Return 1002
         ElseIf weight < 140 And weight > 130 Then
-            Return CInt(1002 - (weight - 130) / 9 * 36)
+            Return CInt(1002 - (weight - 130) / 10 * 36)
         ElseIf weight = 140 Then
             Return 966
         ElseIf weight < 150 And weight > 140 Then
-            Return CInt(966 - (weight - 140) / 9 * 37)
+            Return CInt(966 - (weight - 140) / 10 * 37)
         ElseIf weight = 150 Then
             Return 929
         ElseIf weight < 160 And weight > 150 Then
-            Return CInt(929 - (weight - 150) / 9 * 36)
+            Return CInt(929 - (weight - 150) / 10 * 36)
         ElseIf weight = 160 Then
             Return 893
         ElseIf weight < 170 And weight > 160 Then
-            Return CInt(893 - (weight - 160) / 9 * 36)
+            Return CInt(893 - (weight - 160) / 10 * 36)
         ElseIf weight = 170 Then
             Return 857
         ElseIf weight < 180 And weight > 170 Then
-            Return CInt(857 - (weight - 170) / 9 * 37)
+            Return CInt(857 - (weight - 170) / 10 * 37)
         ElseIf weight = 180 Then
             Return 820
         ElseIf weight < 190 And weight > 180 Then
-            Return CInt(820 - (weight - 180) / 9 * 36)
+            Return CInt(820 - (weight - 180) / 10 * 36)
         ElseIf weight = 190 Then
             Return 784
         ElseIf weight < 200 And weight > 190 Then
-            Return CInt(784 - (weight - 190) / 9 * 37)
+            Return CInt(784 - (weight - 190) / 10 * 37)
         ElseIf weight = 200 Then
             Return 747
         ElseIf weight < 210 And weight > 200 Then
-            Return CInt(747 - (weight - 200) / 9 * 37)
+            Return CInt(747 - (weight - 200) / 10 * 37)
         ElseIf weight = 210 Then
             Return 710
         ElseIf weight < 220 And weight > 210 Then
-            Return CInt(710 - (weight - 210) / 9 * 36)
+            Return CInt(710 - (weight - 210) / 10 * 36)
         ElseIf weight = 220 Then
             Return 674
         ElseIf weight < 230 And weight > 220 Then
-            Return CInt(674 - (weight - 220) / 9 * 36)
+            Return CInt(674 - (weight - 220) / 10 * 36)
         ElseIf weight = 230 Then
             Return 638
         ElseIf weight < 240 And weight > 230 Then
-            Return CInt(638 - (weight - 230) / 9 * 37)
+            Return CInt(638 - (weight - 230) / 10 * 37)
         ElseIf weight = 240 Then
             Return 601
         ElseIf weight > 240 Then
@@ -1253,15 +1253,15 @@ Public Class GrowthCharts
         If height = 30 Then
             Return 1147
         ElseIf height < 31 And height > 30 Then
-            Return CInt((37 - height) * 21 + 1126)
+            Return CInt((31 - height) * 21 + 1126)
         ElseIf height = 31 Then
             Return 1126
         ElseIf height < 32 And height > 31 Then
-            Return CInt((36 - height) * 20 + 1106)
+            Return CInt((32 - height) * 20 + 1106)
         ElseIf height = 32 Then
             Return 1106
         ElseIf height < 33 And height > 32 Then
-            Return CInt((35 - height) * 20 + 1086)
+            Return CInt((33 - height) * 20 + 1086)
         ElseIf height = 33 Then
             Return 1086
         ElseIf height < 34 And height > 33 Then
@@ -1269,171 +1269,171 @@ Public Class GrowthCharts
         ElseIf height = 34 Then
             Return 1065
         ElseIf height < 35 And height > 34 Then
-            Return CInt((33 - height) * 20 + 1045)
+            Return CInt((35 - height) * 20 + 1045)
         ElseIf height = 35 Then
             Return 1045
         ElseIf height < 36 And height > 35 Then
-            Return CInt((32 - height) * 20 + 1025)
+            Return CInt((36 - height) * 20 + 1025)
         ElseIf height = 36 Then
             Return 1025
         ElseIf height < 37 And height > 36 Then
-            Return CInt((31 - height) * 21 + 1004)
+            Return CInt((37 - height) * 21 + 1004)
         ElseIf height = 37 Then
             Return 1004
         ElseIf height < 38 And height > 37 Then
-            Return CInt((30 - height) * 20 + 984)
+            Return CInt((38 - height) * 20 + 984)
         ElseIf height = 38 Then
             Return 984
         ElseIf height < 39 And height > 38 Then
-            Return CInt((29 - height) * 20 + 964)
+            Return CInt((39 - height) * 20 + 964)
         ElseIf height = 39 Then
             Return 964
         ElseIf height < 40 And height > 39 Then
-            Return CInt((28 - height) * 21 + 943)
+            Return CInt((40 - height) * 21 + 943)
         ElseIf height = 40 Then
             Return 943
         ElseIf height < 41 And height > 40 Then
-            Return CInt((27 - height) * 20 + 923)
+            Return CInt((41 - height) * 20 + 923)
         ElseIf height = 41 Then
             Return 923
         ElseIf height < 42 And height > 41 Then
-            Return CInt((26 - height) * 20 + 903)
+            Return CInt((42 - height) * 20 + 903)
         ElseIf height = 42 Then
             Return 903
         ElseIf height < 43 And height > 42 Then
-            Return CInt((25 - height) * 20 + 883)
+            Return CInt((43 - height) * 20 + 883)
         ElseIf height = 43 Then
             Return 883
         ElseIf height < 44 And height > 43 Then
-            Return CInt((24 - height) * 21 + 862)
+            Return CInt((44 - height) * 21 + 862)
         ElseIf height = 44 Then
             Return 862
         ElseIf height < 45 And height > 44 Then
-            Return CInt((23 - height) * 20 + 842)
+            Return CInt((45 - height) * 20 + 842)
         ElseIf height = 45 Then
             Return 842
         ElseIf height < 46 And height > 45 Then
-            Return CInt((22 - height) * 21 + 821)
+            Return CInt((46 - height) * 21 + 821)
         ElseIf height = 46 Then
             Return 821
         ElseIf height < 47 And height > 46 Then
-            Return (21 - height) * 20 + 801
+            Return (47 - height) * 20 + 801
         ElseIf height = 47 Then
             Return 801
         ElseIf height < 48 And height > 47 Then
-            Return CInt((20 - height) * 20 + 781)
+            Return CInt((48 - height) * 20 + 781)
         ElseIf height = 48 Then
             Return 781
         ElseIf height < 49 And height > 48 Then
-            Return CInt((19 - height) * 20 + 761)
+            Return CInt((49 - height) * 20 + 761)
         ElseIf height = 49 Then
             Return 761
         ElseIf height < 50 And height > 49 Then
-            Return CInt((18 - height) * 21 + 740)
+            Return CInt((50 - height) * 21 + 740)
         ElseIf height = 50 Then
             Return 740
         ElseIf height < 51 And height > 50 Then
-            Return CInt((17 - height) * 20 + 720)
+            Return CInt((51 - height) * 20 + 720)
         ElseIf height = 51 Then
             Return 720
         ElseIf height < 52 And height > 51 Then
-            Return CInt((16 - height) * 21 + 699)
+            Return CInt((52 - height) * 21 + 699)
         ElseIf height = 52 Then
             Return 699
         ElseIf height < 53 And height > 52 Then
-            Return CInt((15 - height) * 20 + 679)
+            Return CInt((53 - height) * 20 + 679)
         ElseIf height = 53 Then
             Return 679
         ElseIf height < 54 And height > 53 Then
-            Return CInt((14 - height) * 20 + 659)
+            Return CInt((54 - height) * 20 + 659)
         ElseIf height = 54 Then
             Return 659
         ElseIf height < 55 And height > 54 Then
-            Return CInt((13 - height) * 21 + 638)
+            Return CInt((55 - height) * 21 + 638)
         ElseIf height = 55 Then
             Return 638
         ElseIf height < 56 And height > 55 Then
-            Return CInt((12 - height) * 20 + 618)
+            Return CInt((56 - height) * 20 + 618)
         ElseIf height = 56 Then
             Return 618
         ElseIf height < 57 And height > 56 Then
-            Return CInt((11 - height) * 20 + 598)
+            Return CInt((57 - height) * 20 + 598)
         ElseIf height = 57 Then
             Return 598
         ElseIf height < 58 And height > 57 Then
-            Return CInt((16 - height) * 21 + 577)
+            Return CInt((58 - height) * 21 + 577)
         ElseIf height = 58 Then
             Return 577
         ElseIf height < 59 And height > 58 Then
-            Return CInt((15 - height) * 20 + 557)
+            Return CInt((59 - height) * 20 + 557)
         ElseIf height = 59 Then
             Return 557
         ElseIf height < 60 And height > 59 Then
-            Return CInt((14 - height) * 20 + 537)
+            Return CInt((60 - height) * 20 + 537)
         ElseIf height = 60 Then
             Return 537
         ElseIf height < 61 And height > 60 Then
-            Return CInt((13 - height) * 21 + 516)
+            Return CInt((61 - height) * 21 + 516)
         ElseIf height = 61 Then
             Return 516
         ElseIf height < 62 And height > 61 Then
-            Return CInt((12 - height) * 20 + 496)
+            Return CInt((62 - height) * 20 + 496)
         ElseIf height = 62 Then
             Return 496
         ElseIf height < 63 And height > 62 Then
-            Return CInt((11 - height) * 20 + 476)
+            Return CInt((63 - height) * 20 + 476)
         ElseIf height = 63 Then
             Return 476
         ElseIf height < 64 And height > 63 Then
-            Return CInt((14 - height) * 21 + 455)
+            Return CInt((64 - height) * 21 + 455)
         ElseIf height = 64 Then
             Return 455
         ElseIf height < 65 And height > 64 Then
-            Return CInt((13 - height) * 20 + 435)
+            Return CInt((65 - height) * 20 + 435)
         ElseIf height = 65 Then
             Return 435
         ElseIf height < 66 And height > 65 Then
-            Return CInt((12 - height) * 20 + 415)
+            Return CInt((66 - height) * 20 + 415)
         ElseIf height = 66 Then
             Return 415
         ElseIf height < 67 And height > 66 Then
-            Return CInt((11 - height) * 21 + 394)
+            Return CInt((67 - height) * 21 + 394)
         ElseIf height = 67 Then
             Return 394
         ElseIf height < 68 And height > 67 Then
-            Return CInt((16 - height) * 20 + 374)
+            Return CInt((68 - height) * 20 + 374)
         ElseIf height = 68 Then
             Return 374
         ElseIf height < 69 And height > 68 Then
-            Return CInt((15 - height) * 20 + 354)
+            Return CInt((69 - height) * 20 + 354)
         ElseIf height = 69 Then
             Return 354
         ElseIf height < 70 And height > 69 Then
-            Return CInt((14 - height) * 20 + 334)
+            Return CInt((70 - height) * 20 + 334)
         ElseIf height = 70 Then
             Return 334
         ElseIf height < 71 And height > 70 Then
-            Return CInt((13 - height) * 21 + 313)
+            Return CInt((71 - height) * 21 + 313)
         ElseIf height = 71 Then
             Return 313
         ElseIf height < 72 And height > 71 Then
-            Return CInt((12 - height) * 20 + 293)
+            Return CInt((72 - height) * 20 + 293)
         ElseIf height = 72 Then
             Return 293
         ElseIf height < 73 And height > 72 Then
-            Return CInt((11 - height) * 20 + 273)
+            Return CInt((73 - height) * 20 + 273)
         ElseIf height = 73 Then
             Return 273
         ElseIf height < 74 And height > 73 Then
-            Return CInt((13 - height) * 21 + 252)
+            Return CInt((74 - height) * 21 + 252)
         ElseIf height = 74 Then
             Return 252
         ElseIf height < 75 And height > 74 Then
-            Return CInt((12 - height) * 20 + 232)
+            Return CInt((75 - height) * 20 + 232)
         ElseIf height = 75 Then
             Return 232
         ElseIf height < 76 And height > 75 Then
-            Return CInt((11 - height) * 20 + 212)
+            Return CInt((76 - height) * 20 + 212)
         ElseIf height = 76 Then
             Return 212
 
