@@ -140,18 +140,17 @@ Public Class GrowthCharts
     ''' empty-visit check (-6). When no check matches, the unassigned return value is 0.
     ''' </summary>
     Public Function Validate() As Integer
-        Dim visits As PatientData
-        If currentPatientSex.ToString = "" Then
+        If currentPatientSex = 0 Then
             Validate = -1
-        ElseIf currentUnitOfMeasure.ToString = "" Then
+        ElseIf currentUnitOfMeasure = 0 Then
             Validate = -2
-        ElseIf currentPatientType.ToString = "" Then
+        ElseIf currentPatientType = 0 Then
             Validate = -3
-        ElseIf currentGraphType.ToString = "" Then
+        ElseIf currentGraphType = 0 Then
             Validate = -4
-        ElseIf dateOfBirth.ToString = "" Then
+        ElseIf dateOfBirth = Nothing Then
             Validate = -5
-        ElseIf AgeMonths(visits.VisitDate) > 240 Then
+        ElseIf visitRecords.Cast(Of PatientData).Any(Function(v) AgeMonths(v.VisitDate) > 240) Then
             Validate = -7
         ElseIf visitRecords.Count = 0 Then
             Validate = -6
