@@ -1674,13 +1674,14 @@ Public Class GrowthCharts
     End Function
 
     ''' <summary>
-    ''' Returns the Validate code when it is negative, and 0 otherwise.
+    ''' Returns the Validate code when it is negative. Otherwise yourChart gets the drawn chart and 0 is returned.
     ''' </summary>
     Public Function developerChart(ByRef yourChart As Image) As Integer
         Dim hmm As Integer = Validate()
         If hmm < 0 Then
             Return hmm
         End If
+        yourChart = CreateChart()
 
     End Function
 
