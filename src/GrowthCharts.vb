@@ -1518,17 +1518,17 @@ Public Class GrowthCharts
                 x2 = CInt(xplot + 4)
                 y2 = CInt(yplot + 4)
                 ' The marker covers x-4 to x+4 and y-4 to y+4 inclusive, a 9 by 9 square. SetPixel
-                ' throws for any coordinate outside the image. A mapping that returned 0 (value
-                ' out of chart range) or -7 (age past 252 months) therefore ends the drawing with
-                ' an exception, and later visits are not plotted.
+                ' throws for any coordinate outside the image, so a mapping that returned 0 (value
+                ' out of chart range) or -7 (age past 252 months) leaves this visit's marker out,
+                ' and the other visits are still plotted.
                 For xCount = x1 To x2
                     For yCount = y1 To y2
-                        chartPic.SetPixel(xCount, yCount, Color.Red)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Red)
                     Next
                 Next
                 ' Written after the square so the exact plotted pixel shows as a white dot inside
                 ' the red marker.
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
 
                 visCount = visCount + 1
             End While
@@ -1550,13 +1550,13 @@ Public Class GrowthCharts
                 x2 = CInt(xplot + 4)
                 y2 = CInt(yplot + 4)
                 ' Same 9 by 9 marker as the boys' chart. A girls' mapping that returned 0 or -7
-                ' throws the same out-of-image exception.
+                ' leaves the marker out the same way.
                 For xCount = x1 To x2
                     For yCount = y1 To y2
-                        chartPic.SetPixel(xCount, yCount, Color.Red)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Red)
                     Next
                 Next
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
 
                 visCount = visCount + 1
             End While
@@ -1581,10 +1581,10 @@ Public Class GrowthCharts
                 y2 = CInt(yplot + 4)
                 For xCount = x1 To x2
                     For yCount = y1 To y2
-                        chartPic.SetPixel(xCount, yCount, Color.Red)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Red)
                     Next
                 Next
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
 
                 ' And now male stature chart for height
 
@@ -1607,10 +1607,10 @@ Public Class GrowthCharts
                     For yCount = y1 To y2
                         ' Blue separates the height point from the red weight point drawn for the
                         ' same visit.
-                        chartPic.SetPixel(xCount, yCount, Color.Blue)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Blue)
                     Next
                 Next
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White)
 
                 ' increment count to next visit
                 visCount = visCount + 1
@@ -1638,10 +1638,10 @@ Public Class GrowthCharts
                     For yCount = y1 To y2
                         ' Red marks the weight point. The blue square for height follows in the
                         ' same column.
-                        chartPic.SetPixel(xCount, yCount, Color.Red)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Red)
                     Next
                 Next
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White) ' this is the central point that was plotted on the graph. everything else is just a color outline
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White) ' this is the central point that was plotted on the graph. everything else is just a color outline
 
 
                 row = CType(visitRecords.Item(visCount), PatientData)
@@ -1658,10 +1658,10 @@ Public Class GrowthCharts
                 y2 = CInt(yplot + 4)
                 For xCount = x1 To x2
                     For yCount = y1 To y2
-                        chartPic.SetPixel(xCount, yCount, Color.Blue)
+                        If xplot > 0 And yplot > 0 Then chartPic.SetPixel(xCount, yCount, Color.Blue)
                     Next
                 Next
-                chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White) ' this is the central point that was plotted on the graph. everything else is just a color
+                If xplot > 0 And yplot > 0 Then chartPic.SetPixel(CInt(xplot), CInt(yplot), Color.White) ' this is the central point that was plotted on the graph. everything else is just a color
 
                 'increment count to next visit
                 visCount = visCount + 1

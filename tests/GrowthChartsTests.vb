@@ -46,6 +46,8 @@ Public Class GrowthChartsTests
         Dim p = Patient(GrowthCharts.Sex.Male, GrowthCharts.TypeofGraph.BMIForAge)
         p.AddVisitData(New DateTime(2012, 7, 1), 17, 36, 31)
         p.AddVisitData(TenYears, 20, 55, 86)
+        ' Under 24 months is off the chart: that visit is left out and the others still drawn.
+        p.AddVisitData(New DateTime(2011, 1, 1), 17, 30, 22)
         Dim chart = p.DisplayImage()
         AssertMarker(Color.Red, chart, 202, 1071)
         AssertMarker(Color.Red, chart, 544, 937)
@@ -75,6 +77,8 @@ Public Class GrowthChartsTests
     Public Sub GirlsStatureChartGetsHeaderAndWeightAndHeightMarkers()
         Dim p = Patient(GrowthCharts.Sex.Female, GrowthCharts.TypeofGraph.StatureForAge)
         p.AddVisitData(TenYears, 0, 50, 100)
+        ' A height of 0 has no place on the chart: it is left out, not a failure of the whole chart.
+        p.AddVisitData(New DateTime(2021, 1, 1), 0, 0, 90)
         Dim chart = p.DisplayImage()
         AssertMarker(Color.Red, chart, 556, 1111)
         AssertMarker(Color.Blue, chart, 556, 740)
