@@ -165,6 +165,11 @@ Public Class GrowthCharts
     ''' </summary>
     Public Function AddVisitData(ByVal visitdate As DateTime, ByVal bmi As Double, ByVal height As Double, ByVal weight As Double) As Integer
         Dim aVisit As PatientData
+        ' Metric visits are kept in inches and pounds, the units of the BMI formula and the charts.
+        If currentUnitOfMeasure = Units.Metric Then
+            height = height / 2.54
+            weight = weight / 0.45359237
+        End If
         aVisit.VisitDate = visitdate
         aVisit.BodyMassIndex = bmi
         aVisit.Height = height

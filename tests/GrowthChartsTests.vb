@@ -91,6 +91,11 @@ Public Class GrowthChartsTests
         ' 100 lb at 60 in is BMI 19.53, which the boys' chart puts at y 958.
         p.AddVisitData(TenYears, 0, 60, 100)
         AssertMarker(Color.Red, p.DisplayImage(), 544, 958)
+        ' The same visit in kilograms and centimetres.
+        p = Patient(GrowthCharts.Sex.Male, GrowthCharts.TypeofGraph.BMIForAge)
+        p.UnitsOfMeasure = GrowthCharts.Units.Metric
+        p.AddVisitData(TenYears, 0, 152.4, 45.36)
+        AssertMarker(Color.Red, p.DisplayImage(), 544, 958)
     End Sub
 
     <Fact>
