@@ -216,7 +216,12 @@ Public Class GrowthCharts
         Dim assy As System.Reflection.Assembly = System.Reflection.Assembly.GetCallingAssembly
         Dim assemblyName As String = assy.GetName.Name.ToString
         s = assy.GetManifestResourceStream(strName)
-        getBitmap = New Bitmap(s)
+        ' A Bitmap read from a stream needs that stream while it lives, so keep a copy instead,
+        ' at the file's resolution when it gives one, so the header text keeps its size.
+        Using loaded As New Bitmap(s)
+            getBitmap = New Bitmap(loaded)
+            If loaded.HorizontalResolution > 0 Then getBitmap.SetResolution(loaded.HorizontalResolution, loaded.VerticalResolution)
+        End Using
         s.Close()
     End Function
 
