@@ -1450,12 +1450,12 @@ Public Class GrowthCharts
     End Function
 
     ''' <summary>
-    ''' Draws on the bitmap from GetImage in place, not on a copy. Every call stamps the header and
-    ''' all visit markers again over whatever earlier calls on this instance drew. When sex and
+    ''' Draws on a copy of the bitmap from GetImage, so each call stamps the header and all visit
+    ''' markers on the clean chart, never over what earlier calls drew. When sex and
     ''' graph type match none of the four branches, the result is Nothing.
     ''' </summary>
     Private Function CreateChart() As Bitmap
-        Dim chartPic As Bitmap = GetImage()
+        Dim chartPic As Bitmap = CType(GetImage()?.Clone(), Bitmap)
         Dim x1 As Integer
         Dim y1, y2, x2 As Integer
         ' Graphics.FromImage throws when chartPic is Nothing, so an unset PatientSex or
@@ -1490,6 +1490,7 @@ Public Class GrowthCharts
             ' inside it at y 70 and 100 sit on a plain background rather than over the printed
             ' chart.
             g.FillRectangle(whiteBrush, x4, y4, myWidth, myLength)
+            whiteBrush.Dispose()
             g.DrawString(visit, New Font("arial", 14, FontStyle.Bold), Brushes.Black, 700, 100)
             g.DrawString(name, New Font("arial", 16, FontStyle.Bold), Brushes.Black, 700, 70)
         ElseIf currentGraphType = TypeofGraph.StatureForAge And currentPatientSex = Sex.Male Then
@@ -1503,9 +1504,11 @@ Public Class GrowthCharts
             ' Same white-box approach for the boys' stature image, with a 500 by 100 box at (815,
             ' 65) and text at x 825.
             g.FillRectangle(whiteBrush, x3, y4, myWidth, myLength)
+            whiteBrush.Dispose()
             g.DrawString(visit, New Font("arial", 14, FontStyle.Bold), Brushes.Black, 825, 125)
             g.DrawString(name, New Font("arial", 16, FontStyle.Bold), Brushes.Black, 825, 100)
         End If
+        g.Dispose()
 
         ' This is where the data plotting happens
         If currentGraphType = TypeofGraph.BMIForAge And currentPatientSex = Sex.Male Then
@@ -1696,8 +1699,8 @@ Public Class GrowthCharts
     End Function
 
     ''' <summary>
-    ''' Does not call Validate first. The returned bitmap is the instance's own chart field, so a
-    ''' later call draws onto the same object the caller already holds.
+    ''' Does not call Validate first. Each call returns a new bitmap, so a later call leaves the
+    ''' one the caller already holds as it was.
     ''' </summary>
     Public Function DisplayImage() As Bitmap
         Return CreateChart()
