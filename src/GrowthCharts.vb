@@ -1690,9 +1690,9 @@ Public Class GrowthCharts
     ''' Returns the Validate code when it is negative. Otherwise yourChart gets the drawn chart and 0 is returned.
     ''' </summary>
     Public Function developerChart(ByRef yourChart As Image) As Integer
-        Dim hmm As Integer = Validate()
-        If hmm < 0 Then
-            Return hmm
+        Dim validationCode As Integer = Validate()
+        If validationCode < 0 Then
+            Return validationCode
         End If
         yourChart = CreateChart()
 
