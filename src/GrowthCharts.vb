@@ -214,7 +214,6 @@ Public Class GrowthCharts
     Private Function getBitmap(ByVal strName As String) As Bitmap
         Dim s As Stream
         Dim assy As System.Reflection.Assembly = System.Reflection.Assembly.GetCallingAssembly
-        Dim assemblyName As String = assy.GetName.Name.ToString
         s = assy.GetManifestResourceStream(strName)
         ' A Bitmap read from a stream needs that stream while it lives, so keep a copy instead,
         ' at the file's resolution when it gives one, so the header text keeps its size.
